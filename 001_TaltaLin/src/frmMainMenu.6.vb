@@ -859,7 +859,7 @@ Partial Public Class frmMainMenu
 
         fFilestream = New FileStream("\Program Files\TaltaLin\menu.xml", FileMode.Open, FileAccess.Read)
         oReader = New StreamReader(fFilestream)
-        cCmp = ""
+        cCmp = " "
 
         gMenuCount = 0
 
