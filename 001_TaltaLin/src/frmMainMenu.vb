@@ -90,7 +90,23 @@ Partial Public Class frmMainMenu
         InitializeComponent()
 
         'Add any initialization after the InitializeComponent() call
+        ' On the hand-held a Label takes no taps: each goes to the control that holds the label.
+        For Each holder As Control In New Control() {Me}.Concat(Controls.Cast(Of Control)())
+            For Each lbl As Label In holder.Controls.OfType(Of Label)()
+                AddHandler lbl.MouseDown, Sub(s, e) passToHolder(lbl, "OnMouseDown", e)
+                AddHandler lbl.MouseUp, Sub(s, e) passToHolder(lbl, "OnMouseUp", e)
+                AddHandler lbl.Click, Sub(s, e) passToHolder(lbl, "OnClick", e)
+            Next
+        Next
 
+    End Sub
+    ''' <summary>
+    ''' Raises the event on the label's holder, with a mouse position in the holder's coordinates.
+    ''' </summary>
+    Private Sub passToHolder(ByVal lbl As Label, ByVal onEvent As String, ByVal e As EventArgs)
+        Dim m As MouseEventArgs = TryCast(e, MouseEventArgs)
+        If m IsNot Nothing Then e = New MouseEventArgs(m.Button, m.Clicks, m.X + lbl.Left, m.Y + lbl.Top, m.Delta)
+        GetType(Control).GetMethod(onEvent, System.Reflection.BindingFlags.Instance Or System.Reflection.BindingFlags.NonPublic).Invoke(lbl.Parent, New Object() {e})
     End Sub
     'Form overrides dispose to clean up the component list.
     Protected Overloads Overrides Sub Dispose(ByVal disposing As Boolean)
