@@ -584,7 +584,7 @@ Partial Public Class frmMainMenu
                 bOK = fInfo.Exists
 
                 If bOK Then
-                    Dim oBitmap As New Bitmap(cFilePath)
+                    Dim oBitmap As New Bitmap(New FileStream(cFilePath, FileMode.Open, FileAccess.Read))
                     imgClientLogo.Image = oBitmap
                     imgClientLogo.SizeMode = PictureBoxSizeMode.StretchImage
                 End If

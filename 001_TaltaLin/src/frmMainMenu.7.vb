@@ -809,7 +809,7 @@ Partial Public Class frmMainMenu
             If (tHasFile) Then
 
                 Dim myBitmap As System.Drawing.Bitmap
-                myBitmap = New System.Drawing.Bitmap(lPath)
+                myBitmap = New System.Drawing.Bitmap(New FileStream(lPath, FileMode.Open, FileAccess.Read))
 
                 Dim zoomH As Long = myBitmap.Height
                 Dim zoomW As Long = myBitmap.Width
