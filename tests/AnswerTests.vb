@@ -20,3 +20,69 @@ Public Class AnswerTests
         form.Dispose()
     End Sub
 End Class
+
+''' <summary>Job 3: the pads, the keys and the pages of one visit.</summary>
+Public Class VisitAnswerTests
+    <Fact>
+    Public Sub KeysPadsEnterAndPagesFillTheAnswers()
+        Dim form = Start()
+        OpenItem(form, 1)
+        Type(form, "CUST0002")
+        Assert.Equal("CUST0002", Text(form, "lblInfo1a"))
+        PickRow(form, 1)
+        Assert.Equal({"CUST0002", "Baker Bros"}, Answers(form).Take(2).ToArray())
+        Assert.True(Ctl(form, "imgNumpad").Visible)
+        Numpad(form, "5003E")
+        Assert.Equal("5003", Text(form, "lblAnswer3"))
+        Assert.Equal(4, Field(form, "gQuestionRow"))
+        Tap(form, "lblAnswer5", 5, 5)
+        Assert.True(Ctl(form, "imgAlphaPad").Visible)
+        Tap(form, "imgAlphaPad", 10, 10)
+        Tap(form, "imgAlphaPad", 30, 30)
+        Tap(form, "imgAlphaPad", 160, 50)
+        Tap(form, "imgAlphaPad", 10, 10)
+        Assert.Equal("AK A", Text(form, "lblAnswer5"))
+        Tap(form, "imgAlphaPad", 220, 50)
+        Assert.Equal(6, Field(form, "gQuestionRow"))
+        Tap(form, "imgQmenu", 80, 240)
+        Assert.Equal({"Visit date", "Contact", "Outcome", "Signature"}, Enumerable.Range(1, 4).Select(Function(i) Text(form, "lblQuestion" & i)).ToArray())
+        Tap(form, "lblAnswer2", 5, 5)
+        Tap(form, "imgAlphaPad", 30, 10)
+        Assert.Equal("B", Text(form, "lblAnswer2"))
+        Tap(form, "imgTopPgBtns", 60, 10)
+        Assert.Equal({"CUST0002", "Baker Bros", "5003", "", "AK A"}, Answers(form).Take(5).ToArray())
+        Tap(form, "imgQmenu", 80, 240)
+        Assert.Equal("B", Text(form, "lblAnswer2"))
+        form.Dispose()
+    End Sub
+End Class
+
+''' <summary>Job 7: Total from rate and quantity, less the discount; the marked-up rate and Total.</summary>
+Public Class TotalTests
+    <Fact>
+    Public Sub EnterAfterQuantityOrDiscountFillsTheTotal()
+        Dim form = Start()
+        OpenItem(form, 3)
+        Tap(form, "lblAnswer6", 5, 5)
+        Numpad(form, "2.5E4E")
+        Assert.Equal("$10.00", Text(form, "lblAnswer9"))
+        Numpad(form, "25E")
+        Assert.Equal("$7.50", Text(form, "lblAnswer9"))
+        Assert.Equal(9, Field(form, "gQuestionRow"))
+        form.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub EnterWithMarkupFillsTheMarkedUpRateAndTotal()
+        Dim form = Start()
+        OpenItem(form, 4)
+        OpenSearch(form)
+        PickRow(form, 1)
+        PickRow(form, 2)
+        Assert.Equal("$1.25", Text(form, "lblAnswer5"))
+        Tap(form, "lblAnswer6", 5, 5)
+        Numpad(form, "2E20E")
+        Assert.Equal({"1.50", "$3.00"}, Answers(form).Skip(7).ToArray())
+        form.Dispose()
+    End Sub
+End Class

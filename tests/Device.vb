@@ -113,8 +113,8 @@ Public Module Device
 
     ''' <summary>Picks search-list row n: a tap focuses it, and a tap on the focused row picks it.</summary>
     Public Sub PickRow(ByVal form As Object, ByVal n As Integer)
+        If CInt(Field(form, "gInfoFocus")) <> n Then TapRow(form, n)
         TapRow(form, n)
-        If Ctl(form, "pnlInfo").Visible Then TapRow(form, n)
     End Sub
 
     ''' <summary>The centre of a keypad key: Y 10 for the top row, 50 for the bottom row.</summary>

@@ -50,4 +50,78 @@ Public Class LookupTests
         Assert.Equal(PictureBoxSizeMode.StretchImage, logo.SizeMode)
         form.Dispose()
     End Sub
+
+    Private Shared Function ListRows(ByVal form As Object) As String()
+        Return Enumerable.Range(1, 8).Select(Function(i) Text(form, "lblInfo" & i & "a") & "|" & Text(form, "lblInfo" & i & "b")).ToArray()
+    End Function
+
+    <Fact>
+    Public Sub BrowseAllPagesForwardAndBackWithTheCapturedRecordsMergedIn()
+        LayOut()
+        File.WriteAllLines(DataDir & "CustomersX.dat", {"CUST0002" & vbTab & "Baker Brothers" & vbTab & "555-0202" & vbTab & vbTab & vbTab})
+        Dim form = Start(False)
+        OpenItem(form, 2)
+        OpenSearch(form)
+        Assert.Equal("CUST0002| Baker Brothers", ListRows(form)(1))
+        Assert.Equal("CUST0008| Harbour Inn", ListRows(form)(7))
+        Tap(form, "imgSearch", 80, 250)
+        Assert.Equal({"CUST0009| Island Market", "CUST0010| Jolly Pub", "| "}, ListRows(form).Take(3).ToArray())
+        Tap(form, "imgSearch", 50, 250)
+        Assert.Equal("CUST0001| Acme Traders", ListRows(form)(0))
+        PickRow(form, 2)
+        Assert.Equal({"CUST0002", "Baker Brothers", "555-0202"}, Answers(form).Take(3).ToArray())
+        form.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub ATypedSearchKeyListsTheMatchingRecordsThenTheNewOnesCaptured()
+        LayOut()
+        File.WriteAllLines(DataDir & "CustomersX.dat", {"(new)" & vbTab & "New Shop" & vbTab & "555-0199" & vbTab & vbTab & vbTab})
+        Dim form = Start(False)
+        OpenItem(form, 2)
+        OpenSearch(form)
+        Tap(form, "lblSearchkey", 5, 5)
+        Assert.True(Ctl(form, "imgAlphaPad").Visible)
+        For Each x As Integer In {70, 90}
+            Tap(form, "imgAlphaPad", x, 10)
+        Next
+        Tap(form, "imgAlphaPad", 40, 30)
+        Tap(form, "imgAlphaPad", 180, 10)
+        Assert.Equal("DELI", Text(form, "lblSearchkey"))
+        Tap(form, "imgAlphaPad", 220, 50)
+        Assert.Equal({"CUST0005| Eastside Deli", "(new)| New Shop", "| "}, ListRows(form).Take(3).ToArray())
+        form.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub AMultiSelectListPutsTheChosenRowsInTheAnswer()
+        Dim form = Start()
+        OpenItem(form, 1)
+        Tap(form, "lblAnswer4", 5, 5)
+        OpenSearch(form)
+        Assert.Equal({"ITM001| Cola", "ITM002| Lemonade", "ITM003| Crisps", "ITM004| Peanuts"}, ListRows(form).Take(4).ToArray())
+        TapRow(form, 1)
+        TapRow(form, 3)
+        TapRow(form, 4)
+        TapRow(form, 4)
+        Assert.True(Ctl(form, "pnlInfo").Visible)
+        Tap(form, "imgSearch", 200, 250)
+        Assert.Equal("ITM001 ITM003 ", Text(form, "lblAnswer4"))
+        form.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub ASecondTierListOpensFromTheChosenRowAndFillsTheRecord()
+        Dim form = Start()
+        OpenItem(form, 4)
+        OpenSearch(form)
+        Assert.Equal({"Drinks| ", "Snacks| ", "| "}, ListRows(form).Take(3).ToArray())
+        PickRow(form, 2)
+        Assert.Equal("Snacks", Text(form, "lblSearchkey"))
+        Assert.Equal({"ITM003| Crisps", "ITM004| Peanuts", "| "}, ListRows(form).Take(3).ToArray())
+        PickRow(form, 2)
+        Assert.False(Ctl(form, "pnlInfo").Visible)
+        Assert.Equal({"Snacks", "ITM004", "Peanuts", "", "$1.10"}, Answers(form).Take(5).ToArray())
+        form.Dispose()
+    End Sub
 End Class
