@@ -73,4 +73,26 @@ Public Class ExchangeTests
             service.Stop()
         End Try
     End Sub
+
+    <Fact>
+    Public Sub AShareFolderGivesTheDevicesPicturesTakesTransactionsAndGivesMessages()
+        Dim share As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName()) & "/"
+        Directory.CreateDirectory(share & "north")
+        File.WriteAllText(share & "devicenames.xml", "rep9" & vbTab & "south" & vbLf & "rep1" & vbTab & "north" & vbLf)
+        File.Copy(Path.Combine(RepoDir(), "001_TaltaLin/device/Program Files/TaltaLin/menu.xml"), share & "north/menu.xml")
+        File.Copy(Path.Combine(RepoDir(), "001_TaltaLin/device/My Documents/Talvafen/shop1.jpg"), share & "north/shop2.jpg")
+        File.WriteAllText(share & "north/messages.txt", "Call back" & vbTab & "CUST0002" & vbTab & "5009" & vbTab & "Low" & vbTab & "" & vbTab & vbTab & vbTab & vbTab & "New" & vbTab & vbLf)
+        LayOut()
+        File.WriteAllText(ProgramDir & "talvafen.ini", "netpath=" & share & vbLf & "devicename=rep1" & vbLf)
+        Dim form = Start(False)
+        Assert.Equal("north\", Field(form, "gUserPath"))
+        Assert.True(File.Exists(ProgramDir & "shop2.jpg"))
+        Assert.True(DirectCast(Field(form, "Timer4"), Timer).Enabled)
+        File.WriteAllText(DataDir & "transact.xml", "1.0" & vbLf & "saved line" & vbLf)
+        Raise(Field(form, "Timer4"), "OnTick", EventArgs.Empty)
+        Assert.Equal("1.0" & vbLf & "saved line" & vbLf, File.ReadAllText(share & "north/transact.xml"))
+        Assert.False(File.Exists(DataDir & "transact.xml"))
+        Assert.StartsWith("Call back", File.ReadAllText(DataDir & "messages.txt"))
+        form.Dispose()
+    End Sub
 End Class
