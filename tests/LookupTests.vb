@@ -124,4 +124,21 @@ Public Class LookupTests
         Assert.Equal({"Snacks", "ITM004", "Peanuts", "", "$1.10"}, Answers(form).Take(5).ToArray())
         form.Dispose()
     End Sub
+
+    <Fact>
+    Public Sub TheNumericPadPagesASearchListForwardAndBack()
+        Dim form = Start()
+        OpenItem(form, 2)
+        OpenSearch(form)
+        Tap(form, "lblSearchkey", 5, 5)
+        Tap(form, "imgAlphaPad", 10, 50)
+        Numpad(form, "0E")
+        Tap(form, "lblSearchkey", 5, 5)
+        Tap(form, "imgAlphaPad", 10, 50)
+        Tap(form, "imgNumpad", 80, 10)
+        Assert.Equal({"CUST0009| Island Market", "CUST0010| Jolly Pub", "| "}, ListRows(form).Take(3).ToArray())
+        Tap(form, "imgNumpad", 50, 10)
+        Assert.Equal("CUST0001| Acme Traders", ListRows(form)(0))
+        form.Dispose()
+    End Sub
 End Class

@@ -522,9 +522,9 @@ Partial Public Class frmMainMenu
                     gInfoTop = gInfoTop - 8
                     If gInfoTop < 0 Then
                         gInfoTop = 0
-                        gMultiStoreString = ""     'multiple branch remove
-                        redrawInfolist()
                     End If
+                    gMultiStoreString = ""     'multiple branch remove
+                    redrawInfolist()
                 Else
                     doPageUp()
                 End If
@@ -539,8 +539,8 @@ Partial Public Class frmMainMenu
                         ' + 8 = 299 stays in range for the look-ahead check above.
                         If gInfoTop > 291 Then
                             gInfoTop = 291
-                            redrawInfolist()
                         End If
+                        redrawInfolist()
                     End If
                 Else
                     doPageDown()
