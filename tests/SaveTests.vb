@@ -29,6 +29,15 @@ Public Class SaveTests
         Tap(form, "btnEnter", 100, 10)
     End Sub
 
+    ''' <summary>Picks customer CUST0003 on the customer form and saves it from the Name row.</summary>
+    Private Shared Sub SaveCustomerThree(ByVal form As Object)
+        OpenItem(form, 2)
+        OpenSearch(form)
+        PickRow(form, 3)
+        Tap(form, "lblAnswer2", 5, 5)
+        Tap(form, "btnEnter", 100, 10)
+    End Sub
+
     <Fact>
     Public Sub StrokesOnTheSignaturePanelGoWithTheSavedRecord()
         Dim form = StartVisit()
@@ -47,11 +56,7 @@ Public Class SaveTests
     <Fact>
     Public Sub SavingWritesTheTransactionAndTheKeyOfTheTable()
         Dim form = StartLive()
-        OpenItem(form, 2)
-        OpenSearch(form)
-        PickRow(form, 3)
-        Tap(form, "lblAnswer2", 5, 5)
-        Tap(form, "btnEnter", 100, 10)
+        SaveCustomerThree(form)
         Dim transactions = ReadLines(DataDir & "transact.xml")
         Assert.Equal("1.0", transactions(0))
         Assert.Matches("^\d{12}Customers\tCustomer\tCUST0003\tName\tCorner Cafe\tPhone\t555-0103\tBalance\t\$45.25\tImage\t\t", transactions(1))
@@ -97,11 +102,7 @@ Public Class SaveTests
     <Fact>
     Public Sub InDemonstrationModeNothingIsSavedAndTheNoteShows()
         Dim form = Start()
-        OpenItem(form, 2)
-        OpenSearch(form)
-        PickRow(form, 3)
-        Tap(form, "lblAnswer2", 5, 5)
-        Tap(form, "btnEnter", 100, 10)
+        SaveCustomerThree(form)
         Assert.True(Ctl(form, "lblSending").Visible)
         Assert.StartsWith("Note:   in Demonstration mode no transactions are saved", Text(form, "lblSending"))
         Assert.False(File.Exists(DataDir & "transact.xml"))
