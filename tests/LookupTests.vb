@@ -55,13 +55,19 @@ Public Class LookupTests
         Return Enumerable.Range(1, 8).Select(Function(i) Text(form, "lblInfo" & i & "a") & "|" & Text(form, "lblInfo" & i & "b")).ToArray()
     End Function
 
-    <Fact>
-    Public Sub BrowseAllPagesForwardAndBackWithTheCapturedRecordsMergedIn()
+    ''' <summary>Starts with one captured line in CustomersX.dat and opens the customer search.</summary>
+    Private Shared Function SearchCustomersWith(ByVal captured As String) As TaltaLin.frmMainMenu
         LayOut()
-        File.WriteAllLines(DataDir & "CustomersX.dat", {"CUST0002" & vbTab & "Baker Brothers" & vbTab & "555-0202" & vbTab & vbTab & vbTab})
+        File.WriteAllLines(DataDir & "CustomersX.dat", {captured})
         Dim form = Start(False)
         OpenItem(form, 2)
         OpenSearch(form)
+        Return form
+    End Function
+
+    <Fact>
+    Public Sub BrowseAllPagesForwardAndBackWithTheCapturedRecordsMergedIn()
+        Dim form = SearchCustomersWith("CUST0002" & vbTab & "Baker Brothers" & vbTab & "555-0202" & vbTab & vbTab & vbTab)
         Assert.Equal("CUST0002| Baker Brothers", ListRows(form)(1))
         Assert.Equal("CUST0008| Harbour Inn", ListRows(form)(7))
         Tap(form, "imgSearch", 80, 250)
@@ -75,11 +81,7 @@ Public Class LookupTests
 
     <Fact>
     Public Sub ATypedSearchKeyListsTheMatchingRecordsThenTheNewOnesCaptured()
-        LayOut()
-        File.WriteAllLines(DataDir & "CustomersX.dat", {"(new)" & vbTab & "New Shop" & vbTab & "555-0199" & vbTab & vbTab & vbTab})
-        Dim form = Start(False)
-        OpenItem(form, 2)
-        OpenSearch(form)
+        Dim form = SearchCustomersWith("(new)" & vbTab & "New Shop" & vbTab & "555-0199" & vbTab & vbTab & vbTab)
         Tap(form, "lblSearchkey", 5, 5)
         Assert.True(Ctl(form, "imgAlphaPad").Visible)
         For Each x As Integer In {70, 90}
