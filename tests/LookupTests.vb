@@ -10,12 +10,13 @@ Public Class LookupTests
         Assert.True(Ctl(form, "pnlInfo").Visible)
         Assert.Equal("CUST0001", Text(form, "lblInfo1a"))
         Assert.Equal(" Acme Traders", Text(form, "lblInfo1b"))
-        TapRow(form, 3)
-        Assert.Equal(Color.Red, Ctl(form, "lblInfo3a").ForeColor)
+        ' Rows are 16 pixels high: a tap on the lower part of row 7 is still row 7.
+        Tap(form, "lblInfo7a", 10, 12)
+        Assert.Equal(Color.Red, Ctl(form, "lblInfo7a").ForeColor)
         Assert.Equal("", Text(form, "lblAnswer1"))
-        TapRow(form, 3)
+        Tap(form, "lblInfo7a", 10, 12)
         Assert.False(Ctl(form, "pnlInfo").Visible)
-        Assert.Equal({"CUST0003", "Corner Cafe", "555-0103", "$45.25", ""}, Answers(form).Take(5).ToArray())
+        Assert.Equal({"CUST0007", "Green Grocer", "555-0107", "$5.50", ""}, Answers(form).Take(5).ToArray())
         ' The rows between the lookup and the next question that can be answered are passed over.
         Assert.Equal(3, Field(form, "gQuestionRow"))
         form.Dispose()

@@ -725,10 +725,10 @@ Partial Public Class frmMainMenu
     End Sub
 
     Private Sub pnlInfo_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs) Handles pnlInfo.MouseDown
-        ' Each list row is 15 pixels high, so e.Y 0 to 14 gives row 1 and e.Y 30 gives row 3. A
+        ' Each list row is 16 pixels high, so e.Y 0 to 15 gives row 1 and e.Y 32 gives row 3. A
         ' tap below row 8 matches no case.
         Dim lRow As Integer
-        lRow = (e.Y \ 15) + 1
+        lRow = (e.Y \ 16) + 1
 
         imgAlphaPad.Visible = False
 
