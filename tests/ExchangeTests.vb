@@ -13,11 +13,15 @@ Public Class ExchangeTests
         For Each name As String In Downloads
             File.WriteAllText(Path.Combine(folder, "Talvafen", name), "server " & name & vbLf)
         Next
+        Return FS_WS.Server.Start(folder, FreePort())
+    End Function
+
+    ''' <summary>A loopback port that nothing listens on.</summary>
+    Private Shared Function FreePort() As Integer
         Dim probe As New TcpListener(IPAddress.Loopback, 0)
         probe.Start()
-        Dim port As Integer = DirectCast(probe.LocalEndpoint, IPEndPoint).Port
+        FreePort = DirectCast(probe.LocalEndpoint, IPEndPoint).Port
         probe.Stop()
-        Return FS_WS.Server.Start(folder, port)
     End Function
 
     Private Shared Function Address(ByVal service As HttpListener) As String
@@ -93,6 +97,25 @@ Public Class ExchangeTests
         Assert.Equal("1.0" & vbLf & "saved line" & vbLf, File.ReadAllText(share & "north/transact.xml"))
         Assert.False(File.Exists(DataDir & "transact.xml"))
         Assert.StartsWith("Call back", File.ReadAllText(DataDir & "messages.txt"))
+        ' The office has not collected the last file yet: the new one waits on the device.
+        File.WriteAllText(DataDir & "transact.xml", "1.0" & vbLf & "next line" & vbLf)
+        Raise(Field(form, "Timer4"), "OnTick", EventArgs.Empty)
+        Assert.True(File.Exists(DataDir & "transact.xml"))
+        File.Delete(share & "north/transact.xml")
+        Raise(Field(form, "Timer4"), "OnTick", EventArgs.Empty)
+        Assert.Equal("1.0" & vbLf & "next line" & vbLf, File.ReadAllText(share & "north/transact.xml"))
+        form.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub AnOfficeThatDoesNotAnswerLeavesTheProgramRunningAndTheTransactionsKept()
+        LayOut()
+        File.WriteAllText(ProgramDir & "talvafen.ini", "netpath=http://127.0.0.1:" & FreePort() & "/" & vbLf & "devicename=rep1" & vbLf)
+        File.WriteAllText(DataDir & "transact.xml", "1.0" & vbLf & "saved line" & vbLf)
+        Dim form = Start(False)
+        Raise(Field(form, "Timer4"), "OnTick", EventArgs.Empty)
+        Assert.Equal("Visit", Text(form, "lblMenu1"))
+        Assert.True(File.Exists(DataDir & "transact.xml"))
         form.Dispose()
     End Sub
 End Class

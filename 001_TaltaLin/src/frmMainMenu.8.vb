@@ -570,6 +570,7 @@ Partial Public Class frmMainMenu
                 Try
                     Dim talvafenWS As Talvafen_WS = New Talvafen_WS(gNetPath)
                     talvafenWS.syncFiles()
+                Catch ex As Exception
                 Finally
                 End Try
             Else
@@ -605,6 +606,7 @@ Partial Public Class frmMainMenu
 
                     End If
 
+                Catch ex As Exception
                 Finally
                 End Try
             End If
