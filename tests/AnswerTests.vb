@@ -1,3 +1,5 @@
+Imports System.IO
+
 ''' <summary>Job 3: answer questions on the pads and keys, move between rows and pages.</summary>
 Public Class AnswerTests
     <Fact>
@@ -17,6 +19,20 @@ Public Class AnswerTests
         Tap(form, "imgDateInput", 220, 50)
         Assert.Equal(Text(form, "txtDate") & " " & Text(form, "lstMonth") & " 10:" & Text(form, "txtMinute") & " " & ampm, Text(form, "lblAnswer1"))
         Assert.Equal(2, Field(form, "gQuestionRow"))
+        form.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub EnterAtQuestion17KeepsTheAnswerAndMovesToQuestion18()
+        LayOut()
+        File.AppendAllText(ProgramDir & "menu.xml", "00005" & vbTab & "Count" & vbTab & "Counts" & vbLf & String.Concat(Enumerable.Range(1, 18).Select(Function(i) "105" & i.ToString("00") & vbTab & "Q" & i & vbTab & "20" & vbTab & vbTab & "Q" & i & vbTab & "0" & vbLf)))
+        Dim form = Start(False)
+        OpenItem(form, 5)
+        Tap(form, "imgQmenu", 80, 240)
+        Tap(form, "lblAnswer8", 5, 5)
+        Numpad(form, "7E")
+        Assert.Equal("7", Text(form, "lblAnswer8"))
+        Assert.Equal(9, Field(form, "gQuestionRow"))
         form.Dispose()
     End Sub
 End Class

@@ -20,9 +20,10 @@ Partial Public Class frmMainMenu
     ''' </summary>
     Private gMenuTitles(342, 10) As String
     ''' <summary>
-    ''' Holds 19 entries, indices 0 to 18, the same range as gPageTables.
+    ''' Indices 1 to 18 are the question positions. Indices 19 and 20 stay 0, no question, for the
+    ''' look-ahead past questions 17 and 18.
     ''' </summary>
-    Private gQRefs(18) As Integer
+    Private gQRefs(20) As Integer
     Private gPageTables(18) As String
     ''' <summary>
     ''' Indices 0 to 9, ten entries.
@@ -42,7 +43,7 @@ Partial Public Class frmMainMenu
     ''' </summary>
     Private gInfoData(299, 19) As String
     ''' <summary>
-    ''' Indices 0 to 17 give eighteen slots, one fewer than gQRefs.
+    ''' Indices 0 to 17 give eighteen slots, one fewer than gPageTables.
     ''' </summary>
     Private gTemporaryAnswers(17) As String
     Private gInfoTop As Integer
