@@ -85,6 +85,15 @@ Public Class TotalTests
         Numpad(form, "25E")
         Assert.Equal("$7.50", Text(form, "lblAnswer9"))
         Assert.Equal(9, Field(form, "gQuestionRow"))
+        ' A discount or a rate that is a lone "." so far counts as 0.
+        Tap(form, "lblAnswer8", 5, 5)
+        Tap(form, "imgNumpad", 50, 50)
+        Numpad(form, ".E")
+        Assert.Equal("$10.00", Text(form, "lblAnswer9"))
+        Tap(form, "lblAnswer6", 5, 5)
+        Tap(form, "imgNumpad", 50, 50)
+        Numpad(form, ".EE")
+        Assert.Equal("$0.00", Text(form, "lblAnswer9"))
         form.Dispose()
     End Sub
 
@@ -99,6 +108,11 @@ Public Class TotalTests
         Tap(form, "lblAnswer6", 5, 5)
         Numpad(form, "2E20E")
         Assert.Equal({"1.50", "$3.00"}, Answers(form).Skip(7).ToArray())
+        ' A markup that is a lone "." so far counts as 0.
+        Tap(form, "lblAnswer7", 5, 5)
+        Tap(form, "imgNumpad", 50, 50)
+        Numpad(form, ".E")
+        Assert.Equal({"1.25", "$2.50"}, Answers(form).Skip(7).ToArray())
         form.Dispose()
     End Sub
 End Class

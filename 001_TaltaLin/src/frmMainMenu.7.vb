@@ -342,8 +342,10 @@ Partial Public Class frmMainMenu
             End If
             QTYValue = 1
             If (QTYString.Length > 0) Then
+                ' Text that is not a number yet, such as "." or "$", keeps the value set above.
                 Try
                     QTYValue = Convert.ToSingle(QTYString)
+                Catch ex As FormatException
                 Finally
                 End Try
 
@@ -357,6 +359,7 @@ Partial Public Class frmMainMenu
         If (lblAnswer8.Text.Length > 0 AndAlso Not lblAnswer8.Text.Equals(".")) Then
             Try
                 RateValue = Convert.ToSingle(lblAnswer8.Text)
+            Catch ex As FormatException
             Finally
             End Try
 
@@ -381,8 +384,10 @@ Partial Public Class frmMainMenu
                 QTYString = lblAnswer6.Text
             End If
 
+            ' Text that is not a number yet, such as "." or "$", keeps the value set above.
             Try
                 RateValue = Convert.ToSingle(QTYString)
+            Catch ex As FormatException
             Finally
 
             End Try
@@ -393,6 +398,7 @@ Partial Public Class frmMainMenu
         If (lblAnswer7.Text.Length > 0 AndAlso Not lblAnswer7.Text.Equals(".")) Then
             Try
                 AmountValue = Convert.ToSingle(lblAnswer7.Text)
+            Catch ex As FormatException
             Finally
             End Try
 
@@ -407,6 +413,7 @@ Partial Public Class frmMainMenu
         If (lblAnswer8.Text.Length > 0) Then
             Try
                 DiscountValue = Convert.ToSingle(lblAnswer8.Text)
+            Catch ex As FormatException
             Finally
             End Try
 
@@ -434,8 +441,10 @@ Partial Public Class frmMainMenu
                 QTYString = lblAnswer5.Text
             End If
 
+            ' Text that is not a number yet, such as "." or "$", keeps the value set above.
             Try
                 RateValue = Convert.ToSingle(QTYString)
+            Catch ex As FormatException
             Finally
 
             End Try
@@ -446,6 +455,7 @@ Partial Public Class frmMainMenu
         If (lblAnswer6.Text.Length > 0 AndAlso Not lblAnswer6.Text.Equals(".")) Then
             Try
                 QTYValue = Convert.ToSingle(lblAnswer6.Text)
+            Catch ex As FormatException
             Finally
             End Try
 
@@ -456,6 +466,7 @@ Partial Public Class frmMainMenu
         If (lblAnswer7.Text.Length > 0) Then
             Try
                 MarkupValue = Convert.ToSingle(lblAnswer7.Text)
+            Catch ex As FormatException
             Finally
             End Try
 
