@@ -56,7 +56,15 @@ Public Class SaveTests
     <Fact>
     Public Sub SavingWritesTheTransactionAndTheKeyOfTheTable()
         Dim form = StartLive()
+        ' A transaction file that cannot be written stops the save; the answers wait for another try.
+        Directory.CreateDirectory(DataDir & "transact.xml")
         SaveCustomerThree(form)
+        Assert.Equal("Not saved - try again", Text(form, "lblSending"))
+        Assert.True(Ctl(form, "lblSending").Visible)
+        Assert.False(File.Exists(DataDir & "CustomersX.dat"))
+        Directory.Delete(DataDir & "transact.xml")
+        Tap(form, "lblAnswer2", 5, 5)
+        Tap(form, "btnEnter", 100, 10)
         Dim transactions = ReadLines(DataDir & "transact.xml")
         Assert.Equal("1.0", transactions(0))
         Assert.Matches("^\d{12}Customers\tCustomer\tCUST0003\tName\tCorner Cafe\tPhone\t555-0103\tBalance\t\$45.25\tImage\t\t", transactions(1))

@@ -395,10 +395,15 @@ Partial Public Class frmMainMenu
             gInputString = cdateString & gInputString
             lblSending.Text = "sending.."
             lblSending.Left = 150
-            ' A failed write is discarded and the save continues without telling the user.
+            ' A failed write stops the save and says so; the answers stay on screen for another
+            ' try.
             Try
                 Call appendTransactionFile()
             Catch ex As Exception
+                lblSending.Text = "Not saved - try again"
+                lblSending.Left = 0
+                lblSending.Visible = True
+                Return
             End Try
 
             ' The pen coordinates are added after the transaction line is written, so they go only
