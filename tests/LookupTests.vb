@@ -24,7 +24,12 @@ Public Class LookupTests
 
     <Fact>
     Public Sub APictureFieldShowsUnderImageInProportionAndATapEnlargesIt()
-        Dim form = Start()
+        LayOut()
+        ' The picture's name has more than six letters: shop1 becomes storefront, in the table's
+        ' line encoding.
+        File.WriteAllText(DataDir & "Customers.dat", File.ReadAllText(DataDir & "Customers.dat").Replace("wlst5", "wxsvijvsrx"))
+        File.Move(DataDir & "shop1.jpg", DataDir & "storefront.jpg")
+        Dim form = Start(False)
         OpenItem(form, 2)
         OpenSearch(form)
         PickRow(form, 1)

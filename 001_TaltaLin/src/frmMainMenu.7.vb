@@ -699,10 +699,11 @@ Partial Public Class frmMainMenu
             Dim strHold As String
             ' Columns 2..19 of the chosen row feed answers 1..18. Text over 13 characters with no
             ' space in its first 14 gets a space after character 13, e.g. "ABCDEFGHIJKLMNOP"
-            ' becomes "ABCDEFGHIJKLM NOP", so the label has a break point.
+            ' becomes "ABCDEFGHIJKLM NOP", so the label has a break point. An "image()" cell keeps
+            ' its picture name whole.
             For i As Integer = 1 To 18
                 strHold = gInfoData(gInfoFocus + gInfoTop, i + 1)
-                If (strHold.Length > 13) Then
+                If (strHold.Length > 13 AndAlso Not strHold.StartsWith("image()", StringComparison.Ordinal)) Then
                     Dim intSpacer As Integer
                     intSpacer = strHold.IndexOf(" ")
                     If (intSpacer < 0 Or intSpacer > 13) Then
