@@ -315,7 +315,7 @@ Partial Public Class frmMainMenu
                 Next
 
                 ' A row is kept only if it matched and has a heading; otherwise its slot is
-                ' reused.
+                ' cleared and reused.
                 If nFoundinTitle1 > 0 Or nFoundinTitle2 > 0 Then
                     If gInfoData(nDatarow, 0).Equals("") = False Then
                         nDatarow = nDatarow + 1
@@ -343,6 +343,10 @@ Partial Public Class frmMainMenu
                         If nDatarow > 99 Then
                             Exit Do
                         End If
+                    Else
+                        For k = 0 To 19
+                            gInfoData(nDatarow, k) = ""
+                        Next
                     End If
                 Else
                     ' A non-matching row's partial fields are cleared so the next file row reuses

@@ -112,7 +112,8 @@ Partial Public Class frmMainMenu
 
                     Dim tDateValue As Integer
                     tDateValue = Convert.ToInt32(txtDate.Text)
-                    ' Days over 31 reset to "01". Hours over 12 clamp to "12" below.
+                    ' Days over 31 reset to "01". Hours over 12 clamp to "12" and minutes over 59
+                    ' reset to "00" below.
                     If (tDateValue > 31) Then
                         txtDate.Text = "01"
                     End If
@@ -148,7 +149,7 @@ Partial Public Class frmMainMenu
 
                     Dim tMinuteValue As Integer
                     tMinuteValue = Convert.ToInt32(txtMinute.Text)
-                    If (tMinuteValue > 60) Then
+                    If (tMinuteValue > 59) Then
                         txtMinute.Text = "00"
                     End If
 
@@ -531,6 +532,8 @@ Partial Public Class frmMainMenu
                     lblAnswer7.Text = gMultiSelectString
                 Case 8
                     lblAnswer8.Text = gMultiSelectString
+                Case 9
+                    lblAnswer9.Text = gMultiSelectString
             End Select
 
             gMultiSelectString = ""
@@ -551,7 +554,7 @@ Partial Public Class frmMainMenu
         ElseIf (gMenuItem = 98) Then
             ' Mode 98 puts the chosen item into answer 7 and moves to mode 99, where the next
             ' selection rebuilds page one.
-            lblAnswer7.Text = gInfoData(gInfoFocus, 0)
+            lblAnswer7.Text = gInfoData(gInfoFocus + gInfoTop, 0)
 
             lblASelection.Text = lblAnswer7.Text
 
@@ -826,6 +829,7 @@ Partial Public Class frmMainMenu
                 Dim zoomH As Long = myBitmap.Height
                 Dim zoomW As Long = myBitmap.Width
 
+                If imgImage.Image IsNot Nothing Then imgImage.Image.Dispose()
                 imgImage.Image = myBitmap
                 imgImage.Top = 41
                 imgImage.Left = 8
