@@ -54,6 +54,13 @@ Public Class ExchangeTests
             office.syncFiles()
             Assert.Equal("local" & vbLf, File.ReadAllText(DataDir & "Customers.dat"))
             Assert.Equal("newer" & vbLf, File.ReadAllText(DataDir & "messages.txt"))
+
+            ' The office could not store the upload: the transactions wait on the device.
+            File.Delete(Path.Combine(folder, "Talvafen", "transact.xml"))
+            Directory.CreateDirectory(Path.Combine(folder, "Talvafen", "transact.xml"))
+            File.WriteAllText(DataDir & "transact.xml", "next line" & vbLf)
+            office.syncFiles()
+            Assert.Equal("next line" & vbLf, File.ReadAllText(DataDir & "transact.xml"))
         Finally
             service.Stop()
         End Try

@@ -3,7 +3,8 @@
 ' libTalvafenWS calls it, over a folder with one subfolder a device:
 '   GetFile         the text of <folder>/<DeviceID>/<sFileName>
 '   GetFileDateTime that file's last write time
-'   PutFile         appends Content to that file, creating it, and answers True
+'   PutFile         appends Content to that file, creating it, and answers True, or False
+'                   where the file can't be written
 ' A file the folder lacks answers a SOAP fault, as a service method that throws would.
 ' Start: FS_WS.exe <folder> <port>; it listens on 127.0.0.1 only.
 Imports System.IO
@@ -73,9 +74,13 @@ Public Module Server
                     If Not File.Exists(filePath) Then Throw New FileNotFoundException("Could not find file " & filePath)
                     result = XmlConvert.ToString(File.GetLastWriteTime(filePath), XmlDateTimeSerializationMode.Local)
                 Case "PutFile"
-                    Directory.CreateDirectory(Path.GetDirectoryName(filePath))
-                    File.AppendAllText(filePath, arg("Content"))
-                    result = "true"
+                    Try
+                        Directory.CreateDirectory(Path.GetDirectoryName(filePath))
+                        File.AppendAllText(filePath, arg("Content"))
+                        result = "true"
+                    Catch ex As Exception When TypeOf ex Is IOException OrElse TypeOf ex Is UnauthorizedAccessException
+                        result = "false"
+                    End Try
                 Case Else
                     Throw New InvalidOperationException("FS_WS has no method " & method.LocalName)
             End Select

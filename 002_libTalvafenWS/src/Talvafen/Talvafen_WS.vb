@@ -35,10 +35,12 @@ Public Class Talvafen_WS
     ''' <summary>
     ''' Uploads pending transactions first, then downloads Customers, messages, StockItems and
     ''' Suppliers in that order. A web service exception is not caught here, so it ends the sync and
-    ''' skips the files after it.
+    ''' skips the files after it. Returns False when the server did not store the upload or a
+    ''' downloaded file could not be written.
     ''' </summary>
     Public Function syncFiles() As Boolean
         ''E.G  upload transactions, download the datafiles (if newer)
+        syncFiles = True
 
         ''Upload the sales data (in case I havent been able to do it yet!)
         If System.IO.File.Exists("\My Documents\Talvafen\transact.xml") Then
@@ -46,10 +48,13 @@ Public Class Talvafen_WS
             Dim f As StreamReader = System.IO.File.OpenText("\My Documents\Talvafen\transact.xml")
             s = f.ReadToEnd
             f.Close()
-            myWS.PutFile("transact.xml", "Talvafen", s)
-            ' Reached only if PutFile returned without throwing; otherwise the transactions stay
-            ' on disk for the next sync.
-            System.IO.File.Delete("\My Documents\Talvafen\transact.xml")
+            ' Deleted only when the server answers that it stored them; otherwise the
+            ' transactions stay on disk for the next sync.
+            If myWS.PutFile("transact.xml", "Talvafen", s) Then
+                System.IO.File.Delete("\My Documents\Talvafen\transact.xml")
+            Else
+                syncFiles = False
+            End If
         End If
         ''Dowload the datafiles (if newer)
         Dim bDownload As Boolean = False
@@ -66,14 +71,21 @@ Public Class Talvafen_WS
         End If
         If bDownload Then
             Dim sCustomers As String = myWS.GetFile("Customers.dat", "Talvafen")
-            ' A local write error is swallowed so the remaining files are still synced.
+            ' A local write error is swallowed so the remaining files are still synced. The file
+            ' is closed either way, and a copy left part-written is removed, so that the next sync
+            ' fetches it again.
             Try
-                Dim f As StreamWriter = System.IO.File.CreateText("\My Documents\Talvafen\Customers.dat")
-                f.Write(sCustomers)
-                f.Flush()
-                f.Close()
+                Using f As StreamWriter = System.IO.File.CreateText("\My Documents\Talvafen\Customers.dat")
+                    f.Write(sCustomers)
+                    f.Flush()
+                End Using
             Catch ex As Exception
                 Dim test As String = ex.Message
+                syncFiles = False
+                Try
+                    System.IO.File.Delete("\My Documents\Talvafen\Customers.dat")
+                Catch
+                End Try
             End Try
         End If
 
@@ -89,12 +101,17 @@ Public Class Talvafen_WS
         If bDownload Then
             Dim sMessage As String = myWS.GetFile("messages.txt", "Talvafen")
             Try
-                Dim f As StreamWriter = System.IO.File.CreateText("\My Documents\Talvafen\messages.txt")
-                f.Write(sMessage)
-                f.Flush()
-                f.Close()
+                Using f As StreamWriter = System.IO.File.CreateText("\My Documents\Talvafen\messages.txt")
+                    f.Write(sMessage)
+                    f.Flush()
+                End Using
             Catch ex As Exception
                 Dim test As String = ex.Message
+                syncFiles = False
+                Try
+                    System.IO.File.Delete("\My Documents\Talvafen\messages.txt")
+                Catch
+                End Try
             End Try
         End If
 
@@ -110,12 +127,17 @@ Public Class Talvafen_WS
         If bDownload Then
             Dim sStockItems As String = myWS.GetFile("StockItems.dat", "Talvafen")
             Try
-                Dim f As StreamWriter = System.IO.File.CreateText("\My Documents\Talvafen\StockItems.dat")
-                f.Write(sStockItems)
-                f.Flush()
-                f.Close()
+                Using f As StreamWriter = System.IO.File.CreateText("\My Documents\Talvafen\StockItems.dat")
+                    f.Write(sStockItems)
+                    f.Flush()
+                End Using
             Catch ex As Exception
                 Dim test As String = ex.Message
+                syncFiles = False
+                Try
+                    System.IO.File.Delete("\My Documents\Talvafen\StockItems.dat")
+                Catch
+                End Try
             End Try
         End If
 
@@ -131,12 +153,17 @@ Public Class Talvafen_WS
         If bDownload Then
             Dim sSupplierContents As String = myWS.GetFile("Suppliers.dat", "Talvafen")
             Try
-                Dim f As StreamWriter = System.IO.File.CreateText("\My Documents\Talvafen\Suppliers.dat")
-                f.Write(sSupplierContents)
-                f.Flush()
-                f.Close()
+                Using f As StreamWriter = System.IO.File.CreateText("\My Documents\Talvafen\Suppliers.dat")
+                    f.Write(sSupplierContents)
+                    f.Flush()
+                End Using
             Catch ex As Exception
                 Dim test As String = ex.Message
+                syncFiles = False
+                Try
+                    System.IO.File.Delete("\My Documents\Talvafen\Suppliers.dat")
+                Catch
+                End Try
             End Try
         End If
 
