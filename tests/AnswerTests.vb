@@ -87,12 +87,10 @@ Public Class TotalTests
         Assert.Equal(9, Field(form, "gQuestionRow"))
         ' A discount or a rate that is a lone "." so far counts as 0.
         Tap(form, "lblAnswer8", 5, 5)
-        Tap(form, "imgNumpad", 50, 50)
-        Numpad(form, ".E")
+        Numpad(form, "C.E")
         Assert.Equal("$10.00", Text(form, "lblAnswer9"))
         Tap(form, "lblAnswer6", 5, 5)
-        Tap(form, "imgNumpad", 50, 50)
-        Numpad(form, ".EE")
+        Numpad(form, "C.EE")
         Assert.Equal("$0.00", Text(form, "lblAnswer9"))
         form.Dispose()
     End Sub
@@ -110,8 +108,7 @@ Public Class TotalTests
         Assert.Equal({"1.50", "$3.00"}, Answers(form).Skip(7).ToArray())
         ' A markup that is a lone "." so far counts as 0.
         Tap(form, "lblAnswer7", 5, 5)
-        Tap(form, "imgNumpad", 50, 50)
-        Numpad(form, ".E")
+        Numpad(form, "C.E")
         Assert.Equal({"1.25", "$2.50"}, Answers(form).Skip(7).ToArray())
         form.Dispose()
     End Sub

@@ -117,12 +117,14 @@ Public Module Device
         TapRow(form, n)
     End Sub
 
-    ''' <summary>The centre of a keypad key: Y 10 for the top row, 50 for the bottom row.</summary>
+    ''' <summary>The centre of a keypad key: Y 10 for the top row, 50 for the bottom row; E is Enter, C Clear.</summary>
     Public Sub Numpad(ByVal form As Object, ByVal keys As String)
         Dim top As String = "12345.", bottom As String = "67890"
         For Each ch As Char In keys
             If ch = "E"c Then
                 Tap(form, "imgNumpad", 220, 50)
+            ElseIf ch = "C"c Then
+                Tap(form, "imgNumpad", 50, 50)
             ElseIf top.IndexOf(ch) >= 0 Then
                 Tap(form, "imgNumpad", 100 + top.IndexOf(ch) * 22, 10)
             Else
