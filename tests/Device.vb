@@ -14,7 +14,7 @@ Public Module Device
 
     Public Function RepoDir() As String
         Dim d As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
-        Do Until Directory.Exists(Path.Combine(d.FullName, "001_TaltaLin"))
+        Do Until Directory.Exists(Path.Combine(d.FullName, "TaltaLin/device"))
             d = d.Parent
         Loop
         Return d.FullName
@@ -26,7 +26,7 @@ Public Module Device
             Dim target As String = "/" & sub_
             If Directory.Exists(target) Then Directory.Delete(target, True)
             Directory.CreateDirectory(target)
-            For Each f As String In Directory.GetFiles(Path.Combine(RepoDir(), "001_TaltaLin/device", sub_))
+            For Each f As String In Directory.GetFiles(Path.Combine(RepoDir(), "TaltaLin/device", sub_))
                 File.Copy(f, Path.Combine(target, Path.GetFileName(f)))
             Next
         Next

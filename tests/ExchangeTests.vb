@@ -90,8 +90,8 @@ Public Class ExchangeTests
         Dim share As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName()) & "/"
         Directory.CreateDirectory(share & "north")
         File.WriteAllText(share & "devicenames.xml", "rep9" & vbTab & "south" & vbLf & "rep1" & vbTab & "north" & vbLf)
-        File.Copy(Path.Combine(RepoDir(), "001_TaltaLin/device/Program Files/TaltaLin/menu.xml"), share & "north/menu.xml")
-        File.Copy(Path.Combine(RepoDir(), "001_TaltaLin/device/My Documents/Talvafen/shop1.jpg"), share & "north/shop2.jpg")
+        File.Copy(Path.Combine(RepoDir(), "TaltaLin/device/Program Files/TaltaLin/menu.xml"), share & "north/menu.xml")
+        File.Copy(Path.Combine(RepoDir(), "TaltaLin/device/My Documents/Talvafen/shop1.jpg"), share & "north/shop2.jpg")
         File.WriteAllText(share & "north/messages.txt", "Call back" & vbTab & "CUST0002" & vbTab & "5009" & vbTab & "Low" & vbTab & "" & vbTab & vbTab & vbTab & vbTab & "New" & vbTab & vbLf)
         LayOut()
         File.WriteAllText(ProgramDir & "talvafen.ini", "netpath=" & share & vbLf & "devicename=rep1" & vbLf)
