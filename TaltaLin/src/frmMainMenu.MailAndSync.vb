@@ -4,10 +4,6 @@ Imports libTalvafenWS.Talvafen
 Partial Public Class frmMainMenu
     Inherits System.Windows.Forms.Form
 
-#Region " Windows Form Designer generated code "
-
-#End Region
-
     ''' <summary>
     ''' Scales the picture to fill from the row labelled "Image" down to y = 229, capped at 225
     ''' wide.
