@@ -22,7 +22,7 @@ Partial Public Class frmMainMenu
 
         gPageImage = ""
 
-        Timer3.Enabled = False
+        tmrFindBlink.Enabled = False
 
         Me.imgFindTurn.Visible = False
         Me.imgSlider.Visible = False
@@ -163,22 +163,22 @@ Partial Public Class frmMainMenu
         gQuestionRow = lRow
 
         ' Stops a search timer started for the previous question from firing on this one.
-        Timer3.Enabled = False
+        tmrFindBlink.Enabled = False
 
-        Dim lQTop As Integer
+        Dim lQuestionId As Integer
 
         ' Questions are paged nine to a screen, so the row is offset by the page; for example row
         ' 3 on page 1 (gPageDown = 1) gives gQRefs index 12.
-        lQTop = lRow + (gPageDown * 9)
+        lQuestionId = lRow + (gPageDown * 9)
 
         If gMenuItem = 99 Then
             Me.lblQSelection.Text = gMessageFields(lRow)
         Else
             ' A reference of 0 means the row has no question, so the prompt is blank.
-            If gQRefs(lQTop) = 0 Then
+            If gQRefs(lQuestionId) = 0 Then
                 Me.lblQSelection.Text = ""
             Else
-                Me.lblQSelection.Text = gMenuTitles(gQRefs(lQTop), 0)
+                Me.lblQSelection.Text = gMenuTitles(gQRefs(lQuestionId), 0)
             End If
         End If
 
@@ -280,7 +280,7 @@ Partial Public Class frmMainMenu
         If gMenuItem = 99 And lRow = 8 Then
             lInputMethod = 3             'REASSIGN TASKS reassign reason is date type
         Else
-            lInputMethod = gMenuStructure(gQRefs(lQTop), 3)      'check the question type 
+            lInputMethod = gMenuStructure(gQRefs(lQuestionId), 3)      'check the question type 
         End If
 
         ' Date inputs (3) keep the one-line selection block. Answers longer than 60 characters go
@@ -312,9 +312,9 @@ Partial Public Class frmMainMenu
             Dim lTableA As String
             ' Because "A" is always appended, the length exceeds 1 only when the title in column 1
             ' is non-empty, so an empty title leaves gSearchTable unchanged.
-            lTableA = gMenuTitles(gQRefs(lQTop), 1) & "A"
+            lTableA = gMenuTitles(gQRefs(lQuestionId), 1) & "A"
             If lTableA.Length > 1 Then
-                gSearchTable = gMenuTitles(gQRefs(lQTop), 1)
+                gSearchTable = gMenuTitles(gQRefs(lQuestionId), 1)
             End If
             ' A lookup question then behaves as method 0: no keypad is shown and the answer comes
             ' from the search list.
@@ -322,9 +322,9 @@ Partial Public Class frmMainMenu
 
             'open search/info screen if no default value
             If Me.lblASelection.Text.Length = 0 Then
-                ' The search screen is opened through Timer3 only when the question has no default
-                ' answer yet.
-                Timer3.Enabled = True
+                ' The find icon blinks, for a tap that opens the search screen, only when the
+                ' question has no default answer yet.
+                tmrFindBlink.Enabled = True
             End If
 
 

@@ -46,7 +46,7 @@ Partial Class frmMainMenu
     Friend WithEvents lblInfo7b As System.Windows.Forms.Label
     Friend WithEvents lblInfo7a As System.Windows.Forms.Label
     Friend WithEvents imgImage As System.Windows.Forms.PictureBox
-    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents tmrSending As System.Windows.Forms.Timer
     Friend WithEvents lblSending As System.Windows.Forms.Label
     Friend WithEvents imgAlphaPad As System.Windows.Forms.PictureBox
     Friend WithEvents lblVersion As System.Windows.Forms.Label
@@ -65,5 +65,5 @@ Partial Class frmMainMenu
     Friend WithEvents imgsplash7 As System.Windows.Forms.PictureBox
     Friend WithEvents imgsplash8 As System.Windows.Forms.PictureBox
     Friend WithEvents imgsplash9 As System.Windows.Forms.PictureBox
-    Friend WithEvents Timer2 As System.Windows.Forms.Timer
+    Friend WithEvents tmrSplash As System.Windows.Forms.Timer
 End Class

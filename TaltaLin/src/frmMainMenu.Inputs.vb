@@ -237,7 +237,7 @@ Partial Public Class frmMainMenu
         getSearchdata()
     End Sub
 
-    Private Sub Timer3_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer3.Tick
+    Private Sub tmrFindBlink_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmrFindBlink.Tick
         ' Each tick toggles visibility, so the icon blinks.
         imgFindTurn.Visible = Not imgFindTurn.Visible
     End Sub

@@ -73,7 +73,7 @@ Partial Class frmMainMenu
         Me.lblInfo1b = New System.Windows.Forms.Label
         Me.lblInfo1a = New System.Windows.Forms.Label
         Me.imgImage = New System.Windows.Forms.PictureBox
-        Me.Timer1 = New System.Windows.Forms.Timer
+        Me.tmrSending = New System.Windows.Forms.Timer
         Me.lblSending = New System.Windows.Forms.Label
         Me.imgAlphaPad = New System.Windows.Forms.PictureBox
         Me.lblVersion = New System.Windows.Forms.Label
@@ -92,7 +92,7 @@ Partial Class frmMainMenu
         Me.imgsplash7 = New System.Windows.Forms.PictureBox
         Me.imgsplash8 = New System.Windows.Forms.PictureBox
         Me.imgsplash9 = New System.Windows.Forms.PictureBox
-        Me.Timer2 = New System.Windows.Forms.Timer
+        Me.tmrSplash = New System.Windows.Forms.Timer
         Me.imgQwertyPad = New System.Windows.Forms.PictureBox
         Me.imgLoadingTopFrame = New System.Windows.Forms.PictureBox
         Me.imgTopPgBtns = New System.Windows.Forms.PictureBox
@@ -107,12 +107,12 @@ Partial Class frmMainMenu
         Me.imgBarcodeInput = New System.Windows.Forms.PictureBox
         Me.imgDrawPanel = New System.Windows.Forms.PictureBox
         Me.imgFindTurn = New System.Windows.Forms.PictureBox
-        Me.Timer3 = New System.Windows.Forms.Timer
+        Me.tmrFindBlink = New System.Windows.Forms.Timer
         Me.pnlComments = New System.Windows.Forms.Panel
         Me.txtComments = New System.Windows.Forms.Label
         Me.imgLoadingBottomFrame = New System.Windows.Forms.PictureBox
         Me.btnMail = New System.Windows.Forms.PictureBox
-        Me.Timer4 = New System.Windows.Forms.Timer
+        Me.tmrSync = New System.Windows.Forms.Timer
         Me.imgMessageTitle = New System.Windows.Forms.PictureBox
         Me.lblRecordCounter = New System.Windows.Forms.Label
         Me.lblNewMessageCount = New System.Windows.Forms.Label
@@ -671,9 +671,9 @@ Partial Class frmMainMenu
         Me.imgImage.SizeMode = System.Windows.Forms.PictureBoxSizeMode.StretchImage
         Me.imgImage.Visible = False
         '
-        'Timer1
+        'tmrSending
         '
-        Me.Timer1.Interval = 8000
+        Me.tmrSending.Interval = 8000
         '
         'lblSending
         '
@@ -801,9 +801,9 @@ Partial Class frmMainMenu
         Me.imgsplash9.Size = New System.Drawing.Size(24, 32)
         Me.imgsplash9.Visible = False
         '
-        'Timer2
+        'tmrSplash
         '
-        Me.Timer2.Interval = 400
+        Me.tmrSplash.Interval = 400
         '
         'imgQwertyPad
         '
@@ -908,9 +908,9 @@ Partial Class frmMainMenu
         Me.imgFindTurn.Size = New System.Drawing.Size(21, 21)
         Me.imgFindTurn.Visible = False
         '
-        'Timer3
+        'tmrFindBlink
         '
-        Me.Timer3.Interval = 300
+        Me.tmrFindBlink.Interval = 300
         '
         'pnlComments
         '
@@ -939,9 +939,9 @@ Partial Class frmMainMenu
         Me.btnMail.Size = New System.Drawing.Size(28, 24)
         Me.btnMail.Visible = False
         '
-        'Timer4
+        'tmrSync
         '
-        Me.Timer4.Interval = 10000
+        Me.tmrSync.Interval = 10000
         '
         'imgMessageTitle
         '

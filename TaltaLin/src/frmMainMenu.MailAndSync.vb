@@ -281,15 +281,15 @@ Partial Public Class frmMainMenu
         Dim i As Integer            'Numeric counter
         Dim h As Integer
         Dim tLabel As String        'String variable to contain label text
-        Dim tTarget As Integer      'Targeted level - range 0 to 9
-        Dim tLevel As Integer       'Temporary Level variable
-        Dim tMatchNotFound As Integer
+        Dim tTarget As Integer      'Targeted row on the page - range 1 to 9
+        Dim tPosition As Integer    'Position of the item in the main menu
+        Dim tMatchFound As Integer
 
 
         'RedrawmainMenu section:
 
-        tMatchNotFound = 0
-        ' On a later page, first confirm some top-level item has a level above 9; if none does,
+        tMatchFound = 0
+        ' On a later page, first confirm some top-level item has a position above 9; if none does,
         ' the page resets to 0 and the method exits without redrawing.
         If gMainPageDown > 0 Then           'Check for more than one page of items
             h = 0
@@ -297,18 +297,18 @@ Partial Public Class frmMainMenu
             ' Inclusive bound: both arrays must have gMenuCount + 1 rows.
             While h <= gMenuCount
                 i = gMenuStructure(h, 0) + gMenuStructure(h, 1)
-                tLevel = gMenuStructure(h, 2)
+                tPosition = gMenuStructure(h, 2)
                 If (i = 0) Then
-                    If tLevel > 9 Then
-                        tMatchNotFound = -1
+                    If tPosition > 9 Then
+                        tMatchFound = -1
                         Exit While
                     End If
                 End If
                 h += 1
             End While
-            ' tMatchNotFound is 0 or -1 (True); Not 0 is -1, so this branch runs when no
+            ' tMatchFound is 0 or -1 (True); Not 0 is -1, so this branch runs when no
             ' second-page item was found.
-            If Not tMatchNotFound Then
+            If Not tMatchFound Then
                 gMainPageDown = 0
                 Exit Sub
             End If
@@ -330,9 +330,9 @@ Partial Public Class frmMainMenu
         While h <= gMenuCount
             tLabel = gMenuTitles(h, 0)
             i = gMenuStructure(h, 0) + gMenuStructure(h, 1)
-            tLevel = gMenuStructure(h, 2)
-            'convert the data level to a value less than 9
-            tTarget = tLevel - (gMainPageDown * 9)
+            tPosition = gMenuStructure(h, 2)
+            'convert the position to a row on the page
+            tTarget = tPosition - (gMainPageDown * 9)
             If i = 0 Then
                 Select Case tTarget
                     Case 1
@@ -382,7 +382,7 @@ Partial Public Class frmMainMenu
         imgSlider.Top = lblMenu1.Top - 2
         pnlSelectBar.Top = lblMenu1.Top
         ' The sync timer is enabled only when a network path is configured.
-        If gNetPath.Length > 0 Then Timer4.Enabled = True
+        If gNetPath.Length > 0 Then tmrSync.Enabled = True
         checkMail()
     End Sub
     Private Sub pnlAselect_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles pnlAselect.MouseDown
@@ -396,7 +396,7 @@ Partial Public Class frmMainMenu
     End Sub
     Private Sub frmMainMenu_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
 
-        Dim tFunctionType As Integer    'search function. 1 = exact, 2 = start of, 3 = multiple choice
+        Dim tInputMethod As Integer     'the question's input method, as in gotoAnswer
         Dim tC As Char = e.KeyChar      'capture keystroke value
         Dim tQuestionId As Integer
 
@@ -404,11 +404,11 @@ Partial Public Class frmMainMenu
         tQuestionId = gQuestionRow + (gPageDown * 9)
 
         If gQRefs(tQuestionId) > 0 Then
-            tFunctionType = gMenuStructure(gQRefs(tQuestionId), 3)
+            tInputMethod = gMenuStructure(gQRefs(tQuestionId), 3)
             ' Question id 1 is always treated as type 5, whatever the menu data says.
-            If (tQuestionId = 1) Then tFunctionType = 5 ' Phase1 -force Serial number search
-            ' Only these function types accept typed characters into the search key.
-            If (tFunctionType = 1 Or tFunctionType = 2 Or tFunctionType = 5 Or tFunctionType = 8) Then
+            If (tQuestionId = 1) Then tInputMethod = 5 ' force Serial number search
+            ' Only these input methods accept typed characters into the search key.
+            If (tInputMethod = 1 Or tInputMethod = 2 Or tInputMethod = 5 Or tInputMethod = 8) Then
 
                 'the only editable text field as this is the Search Key.
                 lblSearchkey.Text = lblSearchkey.Text + (e.KeyChar.ToString())
@@ -612,7 +612,7 @@ Partial Public Class frmMainMenu
     ''' A Windows Forms timer ticks on the UI thread, so the copies below block the screen while
     ''' they run.
     ''' </summary>
-    Private Sub Timer4_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Timer4.Tick
+    Private Sub tmrSync_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmrSync.Tick
 
         'Do a File update check to see if Talvafen Admin has uploaded new files.
         checkFileUpdates()

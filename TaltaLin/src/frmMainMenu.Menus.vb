@@ -569,7 +569,7 @@ Partial Public Class frmMainMenu
                 gSearchTable = gPageTables(gMenuStructure(gQRefs(1), 1))
                 gMenuTitles(gQRefs(1), 1) = gSearchTable
             End If
-            Timer3.Enabled = True
+            tmrFindBlink.Enabled = True
             lblQSelection.Text = lblQuestion1.Text
         End If
     End Sub

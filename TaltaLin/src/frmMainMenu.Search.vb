@@ -30,7 +30,7 @@ Partial Public Class frmMainMenu
         Dim kTitle As String
         Dim kPrevData As String
         Dim nPrevDataCol As Integer
-        Dim nInfoRow As Integer
+        Dim nHasSearchKey As Integer
         Dim nDatarow As Integer
         Dim kSearchKey As String
         Dim nCount As Integer
@@ -47,7 +47,7 @@ Partial Public Class frmMainMenu
 
         imgImage.Visible = False
         pnlComments.Visible = False
-        Timer3.Enabled = False
+        tmrFindBlink.Enabled = False
         imgFindTurn.Visible = False
         pnlInfoTitle.Visible = True
         Cursor.Current = Cursors.WaitCursor
@@ -126,14 +126,13 @@ Partial Public Class frmMainMenu
 
         kSearchKey = lblSearchkey.Text.ToLower
         nCount = 0
-        nInfoRow = 0
+        nHasSearchKey = 0
         If kSearchKey.Length > 0 Then
             lblRecordCounter.Text = "1"
             lblRecordCounter.Visible = True
             lblRecordCounter.Refresh()
-            ' True converts to -1 here; only whether nInfoRow is nonzero is tested later, and
-            ' nonzero means a search key was typed.
-            nInfoRow = True
+            ' True converts to -1 here; only whether nHasSearchKey is nonzero is tested later.
+            nHasSearchKey = True
         End If
         pnlSearchkey.Visible = True
         lblSearchkey.Refresh()
@@ -208,7 +207,7 @@ Partial Public Class frmMainMenu
             Else
                 decryptLine()
                 nCount = nCount + 1
-                If nInfoRow <> 0 Then
+                If nHasSearchKey <> 0 Then
                     lblRecordCounter.Text = nCount.ToString()
                     lblRecordCounter.Refresh()
                 End If
@@ -222,7 +221,7 @@ Partial Public Class frmMainMenu
                     End If
 
                     If gRecordString.Length > 0 Then
-                        If nInfoRow <> 0 Then
+                        If nHasSearchKey <> 0 Then
                             ' The first column and the kTitle column are always searched. The
                             ' kSortTitle column is searched as a second chance.
                             If nLoop = 1 Or kRecordTitles(nLoop - 1) = kTitle Then
@@ -329,7 +328,7 @@ Partial Public Class frmMainMenu
                         Call redrawInfolist()
                         pnlInfo.Refresh()
 
-                        If nInfoRow = 0 Then
+                        If nHasSearchKey = 0 Then
                             ' Without a search key, scanning stops after one screen. For example,
                             ' with gInfoSearchAllRow 0, rows 1 to 8 are kept and nDatarow reaches
                             ' 9.
@@ -501,7 +500,7 @@ Partial Public Class frmMainMenu
 
         ' When there is no key, the list is at the top and exactly one row shows, that row is
         ' selected directly.
-        If nInfoRow = 0 Then
+        If nHasSearchKey = 0 Then
             If gInfoTop = 0 Then
                 If lblInfo2a.Text.Length = 0 Then
                     If lblInfo1a.Text.Length > 0 Then
@@ -740,11 +739,11 @@ Partial Public Class frmMainMenu
         Call setInfoFocus(lRow)
     End Sub
 
-    Private Sub Timer1_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles Timer1.Tick
+    Private Sub tmrSending_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles tmrSending.Tick
         ' The tick hides the sending label once and then stops the timer.
         If lblSending.Visible = True Then
             lblSending.Visible = False
-            Timer1.Enabled = False
+            tmrSending.Enabled = False
         End If
     End Sub
 

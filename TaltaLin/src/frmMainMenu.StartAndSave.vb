@@ -263,9 +263,9 @@ Partial Public Class frmMainMenu
         Dim cFilePath As String
         Dim fFilestream As FileStream
         Dim i As Integer
-        Dim j As Integer
+        Dim lInvoiceLines As Integer
         Dim k As Integer
-        Dim kay As String
+        Dim cKey As String
         Dim cdateString As String
         Dim lInvFlag As Integer
         Dim n As Integer
@@ -431,15 +431,15 @@ Partial Public Class frmMainMenu
                 End Try
 
             End If
-            Timer1.Enabled = True
+            tmrSending.Enabled = True
             doMailDisplay()
             Return
         End If
 
 
         ' The data file's first line is an encoded, tab-separated list of the field names that
-        ' form this table's key. When the file is missing, no key is written, j stays 0 and the
-        ' main menu is shown.
+        ' form this table's key. When the file is missing, no key is written, lInvoiceLines stays 0
+        ' and the main menu is shown.
         cFilePath = "\My Documents\Talvafen\" & sFilename & ".dat"
         bOK = False
         Try
@@ -457,30 +457,30 @@ Partial Public Class frmMainMenu
             gInputString = oReader.ReadLine()
             Call decryptLine()
 
-            kay = ""
+            cKey = ""
             cdateString = ""
 
             ' For each listed field name that matches a question's field name, that answer is
-            ' appended to kay. If kay is still empty after a field, it becomes "(new)". Each field
+            ' appended to cKey. If cKey is still empty after a field, it becomes "(new)". Each field
             ' ends with a tab.
             Do While gInputString.Length > 0
                 stripRecord()
 
                 For i = 1 To 18
                     If gRecordString.Equals(gMenuTitles(gQRefs(i), 2)) Then
-                        kay = kay & gTemporaryAnswers(i - 1)
+                        cKey = cKey & gTemporaryAnswers(i - 1)
                         'get the first field for key
                         If cdateString.Length = 0 Then
-                            cdateString = kay
+                            cdateString = cKey
                         End If
                     End If
                 Next
 
-                If kay.Length = 0 Then
-                    kay = "(new)"
+                If cKey.Length = 0 Then
+                    cKey = "(new)"
                 End If
 
-                kay = kay & Chr(9)
+                cKey = cKey & Chr(9)
             Loop
 
             oReader.Close()
@@ -488,13 +488,13 @@ Partial Public Class frmMainMenu
 
             ' Write out the transaction file
             ' Update Profile file
-            gInputString = kay
+            gInputString = cKey
 
-            ' j is the invoice-lines flag. A value of -1 keeps the form open for the next line
-            ' instead of returning to the main menu.
-            j = 0
+            ' A value of -1 keeps the form open for the next invoice line instead of returning to the
+            ' main menu.
+            lInvoiceLines = 0
             If sFilename.Equals("InvoiceLines") Then
-                j = -1
+                lInvoiceLines = -1
             End If
 
             If Not (gDemoMode) Then
@@ -516,7 +516,7 @@ Partial Public Class frmMainMenu
 
         ' Keeps answers 0 to 2, clears the rest, calls doPageUp and focuses row 4 for the next
         ' line.
-        If j Then
+        If lInvoiceLines Then
             ' Page to Invoicelines 
             For i = 3 To 17
                 gTemporaryAnswers(i) = ""
@@ -532,13 +532,13 @@ Partial Public Class frmMainMenu
         Else
             showMainMenu()
         End If
-        Timer1.Enabled = True
+        tmrSending.Enabled = True
     End Sub
     ''' <summary>
-    ''' Runs on every activation, but gTestCount makes the startup work run once. loadInis must come
-    ''' first, because doCopyFiles reads gNetPath from it. doCopyFiles loads the menu and client
-    ''' name, which set gQwertyOn and gDemoMode, used later here and when saving. Each splash image
-    ''' marks a finished step.
+    ''' Runs on every activation, but gActivateCount makes the startup work run once. loadInis must
+    ''' come first, because doCopyFiles reads gNetPath from it. doCopyFiles loads the menu and
+    ''' client name, which set gQwertyOn and gDemoMode, used later here and when saving. Each splash
+    ''' image marks a finished step.
     ''' </summary>
     Private Sub frmMainMenu_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Activated
         Dim fInfo As FileInfo
@@ -547,9 +547,9 @@ Partial Public Class frmMainMenu
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
         Me.Refresh()
 
-        gTestCount = gTestCount + 1
+        gActivateCount = gActivateCount + 1
 
-        If gTestCount = 1 Then
+        If gActivateCount = 1 Then
             Call loadInis()
             Call doCopyFiles()
 
@@ -599,8 +599,8 @@ Partial Public Class frmMainMenu
             imgSplash.Image = imgsplash4.Image
             imgSplash.Refresh()
 
-            ' Timer2 plays the rest of the splash after this method ends.
-            Timer2.Enabled = True
+            ' tmrSplash plays the rest of the splash after this method ends.
+            tmrSplash.Enabled = True
 
             If gQwertyOn Then
                 imgAlphaPad.Image = imgQwertyPad.Image
@@ -652,7 +652,7 @@ Partial Public Class frmMainMenu
     ''' Shows splash images 5 to 9, one per tick. The sixth tick hides the splash and frames and
     ''' stops the timer.
     ''' </summary>
-    Private Sub Timer2_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer2.Tick
+    Private Sub tmrSplash_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles tmrSplash.Tick
         gSplashCount = gSplashCount + 1
         Select Case gSplashCount
             Case 1
@@ -667,7 +667,7 @@ Partial Public Class frmMainMenu
                 imgSplash.Image = imgsplash9.Image
             Case 6
                 imgSplash.Visible = False
-                Timer2.Enabled = False
+                tmrSplash.Enabled = False
                 imgLoadingTopFrame.Visible = False
                 imgLoadingBottomFrame.Visible = False
         End Select
@@ -1044,7 +1044,7 @@ Partial Public Class frmMainMenu
             lblSending.Text = "sending.."
 
             lblSending.Top = 271
-            Timer1.Interval = 1000
+            tmrSending.Interval = 1000
             gInputString = gInputString.Substring(1)
             Call decryptLine()
             gClientTitle = gInputString

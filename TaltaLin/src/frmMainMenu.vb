@@ -57,7 +57,7 @@ Partial Public Class frmMainMenu
     Private gClientTitle As String
     Private gPageImage As String
     Private gDateFieldFocus As Integer
-    Private gTestCount As Integer
+    Private gActivateCount As Integer
     Private mPenMode As Integer
     Private mWriteX As Integer
     Private mWriteY As Integer
@@ -146,12 +146,12 @@ Partial Public Class frmMainMenu
     Friend WithEvents lblNewMessageCount As System.Windows.Forms.Label
     Friend WithEvents lblRecordCounter As System.Windows.Forms.Label
     Friend WithEvents imgMessageTitle As System.Windows.Forms.PictureBox
-    Friend WithEvents Timer4 As System.Windows.Forms.Timer
+    Friend WithEvents tmrSync As System.Windows.Forms.Timer
     Friend WithEvents btnMail As System.Windows.Forms.PictureBox
     Friend WithEvents imgLoadingBottomFrame As System.Windows.Forms.PictureBox
     Friend WithEvents txtComments As System.Windows.Forms.Label
     Friend WithEvents pnlComments As System.Windows.Forms.Panel
-    Friend WithEvents Timer3 As System.Windows.Forms.Timer
+    Friend WithEvents tmrFindBlink As System.Windows.Forms.Timer
     Friend WithEvents imgFindTurn As System.Windows.Forms.PictureBox
     Friend WithEvents imgDrawPanel As System.Windows.Forms.PictureBox
     Friend WithEvents imgBarcodeInput As System.Windows.Forms.PictureBox
