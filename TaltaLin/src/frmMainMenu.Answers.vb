@@ -480,7 +480,6 @@ Partial Public Class frmMainMenu
 
     Private Sub imgNumpad_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles imgNumpad.MouseDown
 
-        Dim lTemp As String
         Dim ltempval As String
         Dim lint As Integer
 
@@ -575,9 +574,7 @@ Partial Public Class frmMainMenu
                 'backspace
                 If ltempval.Length > 0 Then
                     ' Backspace removes one character and does nothing on empty text.
-                    lint = ltempval.Length - 1
-                    lTemp = ltempval.Substring(0, lint)
-                    ltempval = lTemp
+                    ltempval = ltempval.Substring(0, ltempval.Length - 1)
                 End If
             ElseIf e.X < 121 Then
                 ltempval = ltempval + "6"

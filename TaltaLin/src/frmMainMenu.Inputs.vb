@@ -545,10 +545,7 @@ Partial Public Class frmMainMenu
 
             g2ndInfoTierRow = 0
 
-            Dim tCurrentRow As Integer
-            tCurrentRow = gQuestionRow
-
-            gotoAnswer(tCurrentRow)
+            gotoAnswer(gQuestionRow)
 
             Exit Sub
         ElseIf (gMenuItem = 98) Then

@@ -46,9 +46,9 @@ Partial Public Class frmMainMenu
         Dim x As Single = imgImage.Height / tHeight
         x *= tWidth
         If x < 226 Then  ' select smaller resize setting
-            imgImage.Width = CInt(x)
+            imgImage.Width = x
             ' Narrow pictures are right-aligned at x = 234; for the example above, Left = 148.
-            imgImage.Left = CInt(234.0F - x)
+            imgImage.Left = 234 - x
         Else
             imgImage.Width = 225
             imgImage.Left = 8
@@ -56,7 +56,7 @@ Partial Public Class frmMainMenu
             ' gives Height = 225 / 100 * 50 = 112.5, stored as 112.
             x = 225 / tWidth
             x *= tHeight
-            imgImage.Height = CInt(x)
+            imgImage.Height = x
         End If
         imgImage.Visible = True
     End Sub
@@ -397,7 +397,6 @@ Partial Public Class frmMainMenu
     Private Sub frmMainMenu_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles Me.KeyPress
 
         Dim tInputMethod As Integer     'the question's input method, as in gotoAnswer
-        Dim tC As Char = e.KeyChar      'capture keystroke value
         Dim tQuestionId As Integer
 
         'Accept the keys (by user) and append text to the screen
@@ -454,14 +453,6 @@ Partial Public Class frmMainMenu
         Dim aStream As StreamWriter
 
         Dim SigFile As String = "\My Documents\Talvafen\signatures.xml"
-        'check for errors in the Network settings file
-        Try
-            Dim tFile As FileInfo = New FileInfo(SigFile)
-            Dim tExists As Integer = CInt(tFile.Exists)
-
-        Finally
-        End Try
-
         'save the pen file
         Dim aFileStream As New FileStream(SigFile, FileMode.Append, FileAccess.Write)
         aStream = New StreamWriter(aFileStream)

@@ -2,7 +2,6 @@ Imports libTalvafenWS
 Imports System.IO.StringReader
 Imports System.Xml.XPath
 Imports System.Text.StringBuilder
-Imports TaltaLin.globals
 
 
 Partial Public Class frmMainMenu

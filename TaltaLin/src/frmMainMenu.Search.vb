@@ -226,12 +226,10 @@ Partial Public Class frmMainMenu
                             ' kSortTitle column is searched as a second chance.
                             If nLoop = 1 Or kRecordTitles(nLoop - 1) = kTitle Then
                                 If nFoundinTitle1 = 0 Then
-                                    Dim kSeahKeyTitle1 As String
-                                    kSeahKeyTitle1 = gRecordString.ToLower()
                                     ' IndexOf returns 0 for a match at the start, so 0 is mapped
                                     ' to 1 and -1 is mapped to 0. This makes "> 0" mean found. For
                                     ' example, "ab" in "abc" gives 0, which becomes 1.
-                                    nFoundinTitle1 = kSeahKeyTitle1.IndexOf(kSearchKey)
+                                    nFoundinTitle1 = gRecordString.ToLower().IndexOf(kSearchKey)
                                     If nFoundinTitle1 = 0 Then
                                         nFoundinTitle1 = 1
                                     ElseIf nFoundinTitle1 < 0 Then
@@ -240,9 +238,7 @@ Partial Public Class frmMainMenu
                                 End If
                             ElseIf kRecordTitles(nLoop - 1) = kSortTitle Then
                                 If nFoundinTitle2 = 0 Then
-                                    Dim kSeahKeyTitle2 As String
-                                    kSeahKeyTitle2 = gRecordString.ToLower()
-                                    nFoundinTitle2 = kSeahKeyTitle2.IndexOf(kSearchKey)
+                                    nFoundinTitle2 = gRecordString.ToLower().IndexOf(kSearchKey)
                                     If nFoundinTitle2 = 0 Then
                                         nFoundinTitle2 = 1
                                     ElseIf nFoundinTitle2 < 0 Then

@@ -12,9 +12,7 @@ Partial Public Class frmMainMenu
     ''' </summary>
     Private Sub imgAlphaPad_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles imgAlphaPad.MouseDown
         Dim cLine As String
-        Dim cSpace As String
         Dim k As Integer
-        Dim lChar As String
 
         lblSending.Visible = False
 
@@ -32,9 +30,7 @@ Partial Public Class frmMainMenu
             If e.X > 212 Then
                 'BS
                 If cLine.Length > 0 Then
-                    k = cLine.Length - 1
-                    cSpace = cLine.Substring(0, k)
-                    cLine = cSpace
+                    cLine = cLine.Substring(0, cLine.Length - 1)
                 End If
             Else
                 If gQwertyOn Then
@@ -258,17 +254,14 @@ Partial Public Class frmMainMenu
             Return
         End If
         Dim fInfo As FileInfo
-        Dim bFlag As Boolean
         Dim bOK As Boolean
         Dim cFilePath As String
         Dim fFilestream As FileStream
         Dim i As Integer
         Dim lInvoiceLines As Integer
-        Dim k As Integer
         Dim cKey As String
         Dim cdateString As String
         Dim lInvFlag As Integer
-        Dim n As Integer
         Dim nQuestionRow As Integer
         Dim nRow As Integer
         Dim oReader As System.IO.StreamReader
@@ -342,13 +335,13 @@ Partial Public Class frmMainMenu
         ' The table name comes from the page reference of the first question.
         sFilename = gPageTables(gMenuStructure(gQRefs(nRow), 1))
 
-        gInputString = sFilename & Chr(9)
+        gInputString = sFilename & vbTab
         lInvFlag = 0
 
         ' Menu item 99 is mail. The record is just "Mail" plus answers 1, 2 and 7 from the labels
         ' on screen, and no type 7 check is made.
         If gMenuItem = 99 Then
-            gInputString = "Mail" & Chr(9) & lblAnswer1.Text & Chr(9) & lblAnswer2.Text & Chr(9) & lblAnswer7.Text
+            gInputString = "Mail" & vbTab & lblAnswer1.Text & vbTab & lblAnswer2.Text & vbTab & lblAnswer7.Text
         Else
             'Save the information records.
             For i = 1 To 18
@@ -360,8 +353,8 @@ Partial Public Class frmMainMenu
                 ' Each of the 18 questions adds its field name (title column 2) and its answer,
                 ' each followed by a tab. Empty answers are included, so the record keeps a fixed
                 ' field count.
-                gInputString = gInputString & gMenuTitles(gQRefs(i), 2) & Chr(9)
-                gInputString = gInputString & gTemporaryAnswers(i - 1) & Chr(9)
+                gInputString = gInputString & gMenuTitles(gQRefs(i), 2) & vbTab
+                gInputString = gInputString & gTemporaryAnswers(i - 1) & vbTab
             Next i
         End If
         ' Write out to data and transaction files.
@@ -480,7 +473,7 @@ Partial Public Class frmMainMenu
                     cKey = "(new)"
                 End If
 
-                cKey = cKey & Chr(9)
+                cKey = cKey & vbTab
             Loop
 
             oReader.Close()
@@ -691,7 +684,6 @@ Partial Public Class frmMainMenu
 
         Dim bOK As Boolean
         Dim bService As Boolean
-        Dim ncount As Integer
 
         Dim cFileOld As String
         Dim cFileNew As String
@@ -1085,7 +1077,7 @@ Partial Public Class frmMainMenu
 
         ' Existence is checked before opening, since Append creates the file. A new file starts
         ' with the version code line.
-        bExists = 0
+        bExists = False
         Try
             fInfo = New FileInfo(cFilePath)
             bExists = fInfo.Exists

@@ -80,7 +80,6 @@ Public Class Talvafen_WS
                     f.Flush()
                 End Using
             Catch ex As Exception
-                Dim test As String = ex.Message
                 syncFiles = False
                 Try
                     System.IO.File.Delete("\My Documents\Talvafen\Customers.dat")
@@ -106,7 +105,6 @@ Public Class Talvafen_WS
                     f.Flush()
                 End Using
             Catch ex As Exception
-                Dim test As String = ex.Message
                 syncFiles = False
                 Try
                     System.IO.File.Delete("\My Documents\Talvafen\messages.txt")
@@ -132,7 +130,6 @@ Public Class Talvafen_WS
                     f.Flush()
                 End Using
             Catch ex As Exception
-                Dim test As String = ex.Message
                 syncFiles = False
                 Try
                     System.IO.File.Delete("\My Documents\Talvafen\StockItems.dat")
@@ -158,7 +155,6 @@ Public Class Talvafen_WS
                     f.Flush()
                 End Using
             Catch ex As Exception
-                Dim test As String = ex.Message
                 syncFiles = False
                 Try
                     System.IO.File.Delete("\My Documents\Talvafen\Suppliers.dat")
