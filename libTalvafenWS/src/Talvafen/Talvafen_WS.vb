@@ -71,21 +71,8 @@ Public Class Talvafen_WS
         End If
         If bDownload Then
             Dim sCustomers As String = myWS.GetFile("Customers.dat", "Talvafen")
-            ' A local write error is swallowed so the remaining files are still synced. The file
-            ' is closed either way, and a copy left part-written is removed, so that the next sync
-            ' fetches it again.
-            Try
-                Using f As StreamWriter = System.IO.File.CreateText("\My Documents\Talvafen\Customers.dat")
-                    f.Write(sCustomers)
-                    f.Flush()
-                End Using
-            Catch ex As Exception
-                syncFiles = False
-                Try
-                    System.IO.File.Delete("\My Documents\Talvafen\Customers.dat")
-                Catch
-                End Try
-            End Try
+            ' A local write error is swallowed so the remaining files are still synced.
+            If Not writeLocalFile("Customers.dat", sCustomers) Then syncFiles = False
         End If
 
         bDownload = False
@@ -99,18 +86,7 @@ Public Class Talvafen_WS
         End If
         If bDownload Then
             Dim sMessage As String = myWS.GetFile("messages.txt", "Talvafen")
-            Try
-                Using f As StreamWriter = System.IO.File.CreateText("\My Documents\Talvafen\messages.txt")
-                    f.Write(sMessage)
-                    f.Flush()
-                End Using
-            Catch ex As Exception
-                syncFiles = False
-                Try
-                    System.IO.File.Delete("\My Documents\Talvafen\messages.txt")
-                Catch
-                End Try
-            End Try
+            If Not writeLocalFile("messages.txt", sMessage) Then syncFiles = False
         End If
 
         bDownload = False
@@ -124,18 +100,7 @@ Public Class Talvafen_WS
         End If
         If bDownload Then
             Dim sStockItems As String = myWS.GetFile("StockItems.dat", "Talvafen")
-            Try
-                Using f As StreamWriter = System.IO.File.CreateText("\My Documents\Talvafen\StockItems.dat")
-                    f.Write(sStockItems)
-                    f.Flush()
-                End Using
-            Catch ex As Exception
-                syncFiles = False
-                Try
-                    System.IO.File.Delete("\My Documents\Talvafen\StockItems.dat")
-                Catch
-                End Try
-            End Try
+            If Not writeLocalFile("StockItems.dat", sStockItems) Then syncFiles = False
         End If
 
         bDownload = False
@@ -149,20 +114,31 @@ Public Class Talvafen_WS
         End If
         If bDownload Then
             Dim sSupplierContents As String = myWS.GetFile("Suppliers.dat", "Talvafen")
-            Try
-                Using f As StreamWriter = System.IO.File.CreateText("\My Documents\Talvafen\Suppliers.dat")
-                    f.Write(sSupplierContents)
-                    f.Flush()
-                End Using
-            Catch ex As Exception
-                syncFiles = False
-                Try
-                    System.IO.File.Delete("\My Documents\Talvafen\Suppliers.dat")
-                Catch
-                End Try
-            End Try
+            If Not writeLocalFile("Suppliers.dat", sSupplierContents) Then syncFiles = False
         End If
 
+    End Function
+
+    ''' <summary>
+    ''' Writes a downloaded file under \My Documents\Talvafen. The file is closed either way, and a
+    ''' copy left part-written is removed, so that the next sync fetches it again. Returns False
+    ''' when the file could not be written.
+    ''' </summary>
+    Private Function writeLocalFile(ByVal sFileName As String, ByVal sContents As String) As Boolean
+        Dim sPath As String = "\My Documents\Talvafen\" & sFileName
+        Try
+            Using f As StreamWriter = System.IO.File.CreateText(sPath)
+                f.Write(sContents)
+                f.Flush()
+            End Using
+            Return True
+        Catch ex As Exception
+            Try
+                System.IO.File.Delete(sPath)
+            Catch
+            End Try
+            Return False
+        End Try
     End Function
 
 End Class
